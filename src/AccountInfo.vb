@@ -112,6 +112,20 @@ Public Class AccountInfo
             CancelCurrentRowOrder(SelctRow)
         End If
     End Sub
+    ''' <summary>
+    ''' The row's order goes to the modify form, which opens at that position.
+    ''' </summary>
+    Public Sub ModifyCurrentRowOrder(ByVal CurrRow As DataGridViewRow, ByVal FrmLeft As Integer, ByVal FrmTop As Integer)
+        GetModifyOrderInfo(CurrRow.DataBoundItem)
+        FrmOrderModify.Left = FrmLeft
+        FrmOrderModify.Top = FrmTop
+        FrmOrderModify.BringToFront()
+    End Sub
+
+    Public Sub CancelCurrentRowOrder(ByVal CurrRow As DataGridViewRow)
+        TD_OrderProcess.PlaceCancelOrderTD(CurrRow.DataBoundItem)
+    End Sub
+
     'No Use..
     Public Sub GetCancelOrderInfo(ByRef myOrder As OrderClass)
 

@@ -191,6 +191,7 @@ Public Class FrmTDWeb
 
     Private Sub BtnGetAccountHolding_Click(sender As Object, e As EventArgs) Handles BtnGetAccountHolding.Click
         Dim selectedaccount As String = "TD_" + CmbAccount.Text.Trim
+        Account.GetCurrentWebHoldings()
     End Sub
 
     Private Sub BtnGetAllOrders_Click(sender As Object, e As EventArgs) Handles btnGetAllAccountsOrders.Click

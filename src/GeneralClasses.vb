@@ -16,5 +16,16 @@ Module GeneralClasses
 
     Public y As String = ","
 
+    ''' <summary>
+    ''' The broker's pages that the browser reads and the REST endpoints that GetWebStrTD calls.
+    ''' </summary>
+    Public TDUrl_AccountSummary As String = "https://webbroker.td.com/rest/accounts/summary"
+    Public TDUrl_Holdings As String = "https://webbroker.td.com/holdings?account="
+    Public TDUrl_OrderStatus As String = "https://webbroker.td.com/orderstatus?account="
+    Public TDUrl_OrderValidation As String = "https://webbroker.td.com/rest/orders/validate"
+    Public TDUrl_OrderSetOrder As String = "https://webbroker.td.com/rest/orders/place"
+    Public TDUrl_OrderModify As String = "https://webbroker.td.com/rest/orders/modify"
+    Public TDUrl_OrderCancel As String = "https://webbroker.td.com/rest/orders/cancel"
+
 
 End Module

@@ -14,11 +14,11 @@ Friend Class PCompare(Of T)
 
 
     ''' <summary>
-    ''' Property values must not be Nothing, because ToString is called on them.
+    ''' A property value of Nothing compares as "".
     ''' </summary>
     Friend Function Compare(ByVal x As T, ByVal y As T) As Integer
-        Dim xVal As String = propDes.GetValue(x).ToString
-        Dim yVal As String = propDes.GetValue(y).ToString
+        Dim xVal As String = Convert.ToString(propDes.GetValue(x))
+        Dim yVal As String = Convert.ToString(propDes.GetValue(y))
 
 
         ' A hyphen at position 2 or later is removed, so "1-2" becomes "12". A leading minus sign

@@ -106,7 +106,7 @@ Public Module TDInfoHttp
             .Headers.Add("Cookie", BK.CookieStr)
             .Headers.Add("x-correlation-id", "8e3ac292-496d-1e70-e962-3f03ae5c0131")
             .Headers.Add("x-broker-rest-version", "v1.0")
-            .Headers.Add("X-XSRF-TOKEN", "<XSRF_TOKEN>")
+            .Headers.Add("X-XSRF-TOKEN", BK.XSRF_TOKEN)
             .Headers.Add("x-consumer-name", "com-td-brk-wb-webbroker")
             .Headers.Add("Accept-Encoding", "gzip, deflate")
             .Headers.Add("Accept-Language", "en-CA,en;q=0.8,zh-Hans-CN;q=0.5,zh-Hans;q=0.3")

@@ -57,13 +57,14 @@ Module WebFunctions
         Dim BK_Cookie As System.Net.Cookie
         Dim BK_CookieStr As String = ""
         Dim i As Integer
-        ' An empty collection gives an empty string. Pairs are joined by "; " plus a line break.
+        ' An empty collection gives an empty string. Pairs are joined by "; ", as a Cookie header
+        ' takes no line break.
         For i = 0 To MyCookieCollection.Count - 1
             BK_Cookie = MyCookieCollection.Item(i)
             If i = 0 Then
                 BK_CookieStr = BK_Cookie.Name & "=" & BK_Cookie.Value.ToString
             Else
-                BK_CookieStr = BK_CookieStr & "; " & vbNewLine & BK_Cookie.Name & "=" & BK_Cookie.Value.ToString
+                BK_CookieStr = BK_CookieStr & "; " & BK_Cookie.Name & "=" & BK_Cookie.Value.ToString
             End If
         Next
         Return BK_CookieStr
