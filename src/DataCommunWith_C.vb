@@ -45,16 +45,16 @@ Module DataCommunWith_C
             MsgType = tmp(0)
             Select Case tmp(1)
                 Case "Exit"
-                    MainForm.BeginInvoke(New EventHandler(AddressOf ProcessRTConnectionMsg), tmp(1))
+                    MainForm.BeginInvoke(New EventHandler(AddressOf ProcessRTConnectionMsg), tmp(1), EventArgs.Empty)
                 Case "Connected"
-                    MainForm.BeginInvoke(New EventHandler(AddressOf ProcessRTConnectionMsg), tmp(1))
+                    MainForm.BeginInvoke(New EventHandler(AddressOf ProcessRTConnectionMsg), tmp(1), EventArgs.Empty)
                 Case "Chat"
-                    MainForm.BeginInvoke(New EventHandler(AddressOf ProcessChatMsg), msg)
+                    MainForm.BeginInvoke(New EventHandler(AddressOf ProcessChatMsg), msg, EventArgs.Empty)
                 Case Else
-                    MainForm.BeginInvoke(New EventHandler(AddressOf ProcessRTDataMsg), msg)
+                    MainForm.BeginInvoke(New EventHandler(AddressOf ProcessRTDataMsg), msg, EventArgs.Empty)
             End Select
         Else
-            MainForm.BeginInvoke(New EventHandler(AddressOf ProcessRTDataMsg), msg)
+            MainForm.BeginInvoke(New EventHandler(AddressOf ProcessRTDataMsg), msg, EventArgs.Empty)
         End If
 
     End Sub

@@ -5,7 +5,7 @@ Module ErroMsgProcess
     ''' so the list is reached through the main form's BeginInvoke, which does not wait.
     ''' </summary>
     Public Sub ErrorMsg_Process(ByVal msg As String)
-        MainForm.BeginInvoke(New EventHandler(AddressOf ShowErrorMsg), msg)
+        MainForm.BeginInvoke(New EventHandler(AddressOf ShowErrorMsg), msg, EventArgs.Empty)
     End Sub
 
     Private Sub ShowErrorMsg(sender As Object, e As EventArgs)

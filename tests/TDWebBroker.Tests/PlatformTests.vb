@@ -1,0 +1,60 @@
+<Collection("Program")>
+Public Class PlatformTests
+
+    <Fact>
+    Public Sub ConnectedBringsSummaryHoldingsAndOrdersAndANewOrderCommandIsPlaced()
+        ProgramFixture.ResetAccounts()
+        ProgramFixture.Ui(Sub() Account.GetAccountHoldingAndOrders("ALL"))
+        Using Platform As New PlatformPeer
+            Assert.StartsWith("Connected|", Platform.WaitFor("Connected|"))
+            Platform.Send("Atom|Connected")
+            Assert.Matches("^AccountSummary\|TD_51234567,CAD,Cash,[0-9.]+,", Platform.WaitFor("AccountSummary|"))
+            Platform.WaitFor("AccountHolding|TD_51234575|TD_51234575,")
+            Platform.WaitFor("AccountOrderStatus|TD_51234567")
+
+            Platform.Send("Atom|NewOrder,TD_51234575,PLAT,US,,Sell,30,Limit,4.40,DAY,20261215093000000,A17")
+            Dim Orders As String = Platform.WaitFor("AccountOrderStatus|TD_51234575|", "PLAT")
+            Assert.Contains("TD_51234575,PLAT,US,Sell,Limit,Day,4.40,30,0,", Orders)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConnectWithNoPlatformListeningShowsTheError()
+        ProgramFixture.Ui(Sub()
+                              Dim Form As FrmTDWeb = DataCommunWith_C.MainForm
+                              Dim Closed As New TcpListener(IPAddress.Loopback, 0)
+                              Closed.Start()
+                              Form.TxtPort.Text = CType(Closed.LocalEndpoint, IPEndPoint).Port.ToString
+                              Closed.Stop()
+                              Form.BtnConnect.PerformClick()
+                              GeneralFunctions.Delay(300)
+                              Form.TxtPort.Text = ProgramFixture.PlatformPort().ToString
+                              Assert.Contains("Error: Cannot connect to server. Please try later.", Form.ListBoxCommute.Items.Cast(Of String))
+                              Assert.True(Form.BtnConnect.Enabled)
+                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GetAccountInfoReadsEverythingAndConnects()
+        ProgramFixture.Ui(Sub()
+                              Account.AccountList.Clear()
+                              Account.AllAccountHoldingList.Clear()
+                              Account.AllAccountOrderList.Clear()
+                          End Sub)
+        Dim Accepting As Task(Of TcpClient) = ProgramFixture.Platform.AcceptTcpClientAsync()
+        ' The click stays in the auto-refresh loop, which goes on pumping the program's messages.
+        ProgramFixture.Host.BeginInvoke(New Action(Sub() DataCommunWith_C.MainForm.btnGetAccountInfo.PerformClick()))
+        Assert.True(Accepting.Wait(90000), "the program connects to the platform")
+        ProgramFixture.WaitUntil(Function() DataCommunWith_C.MainForm.ChkAutoRefresh.Checked, "auto-refresh on")
+        ProgramFixture.Ui(Sub()
+                              Assert.Equal(2, Account.AccountList.Count)
+                              Assert.True(Account.AccountList.All(Function(a) a.HoldingScanned And a.OrderScanned))
+                              Assert.Equal(Account.AccountList.Sum(Function(a) a.AccountHoldingList.Count), Account.AllAccountHoldingList.Count)
+                              DataCommunWith_C.MyDataSocket.CloseSockets()
+                              DataCommunWith_C.MainForm.ChkAutoRefresh.Checked = False
+                          End Sub)
+        Accepting.Result.Close()
+        Assert.Equal("127.0.0.1^^^^" & ProgramFixture.PlatformPort(), File.ReadAllLines(ProgramFixture.DataDir & "AppSettings.txt")(1))
+    End Sub
+
+End Class
