@@ -112,7 +112,7 @@ Module DataCommunWith_C
                 End With
                 TD_OrderProcess.PlaceModifyOrderTD(MyOrderModi)
             Case "CancelOrder"
-                If tmp.Length < 6 Then Exit Select
+                If tmp.Length < 7 Then Exit Select
                 Dim MyOrderCancel As New OrderClass
                 With MyOrderCancel
                     .AccountName = tmp(1)
