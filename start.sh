@@ -12,6 +12,7 @@ data="$root/.run/app/C:/Stock/AtomBrokerData"
 mkdir -p "$data/TD_CA"
 [ -f "$data/AppSettings.txt" ] || printf 'AtomTraderIP^^^^Port\n127.0.0.1^^^^5113\n' > "$data/AppSettings.txt"
 cp -n "$root"/src/Data/Template_*.txt "$data/TD_CA/"
+bash "$root/stubs/windows-paths.sh" "$root/.run/app"
 cd "$root/.run/app"
 export http_proxy=http://127.0.0.1:$port XDG_CONFIG_HOME="$root/.run/broker/xdg" MONO_IOMAP=all
 if [ -n "${DISPLAY:-}" ]; then

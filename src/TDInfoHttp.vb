@@ -120,6 +120,7 @@ Public Module TDInfoHttp
             Else
                 ' ASCII encoding turns any non-ASCII character in PostMsg into '?', so form values
                 ' must already be URL-encoded.
+                CurrentReq.Method = "POST"
                 bt = Text.Encoding.ASCII.GetBytes(PostMsg)
                 ' ContentLength has to be set before GetRequestStream opens the body stream.
                 .ContentLength = bt.Length

@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Builds the program, its stand-ins and the tests, then runs every test under Mono and Xvfb, with the broker
-# stand-in started and trusted. Data files land in .run/test/C:/Stock/AtomBrokerData.
+# stand-in started and trusted. The program's data folder lands beside the tests' build, in C:/Stock/AtomBrokerData.
 set -euo pipefail
 root=$(cd "$(dirname "$0")/.." && pwd)
 dotnet build -c Release -nologo -v q "$root/stubs/BrokerServer/BrokerServer.vbproj"
@@ -8,7 +8,10 @@ dotnet build -c Release -nologo -v q "$root/tests/TDWebBroker.Tests/TDWebBroker.
 port=${BROKER_PORT:-18443}
 bash "$root/stubs/broker.sh" "$root/.run/broker-test" "$port"
 trap 'kill "$(cat "$root/.run/broker-test/broker.pid")" 2>/dev/null || true' EXIT
-rm -rf "$root/.run/test" && mkdir -p "$root/.run/test" && cd "$root/.run/test"
+tests_bin="$root/tests/TDWebBroker.Tests/bin/Release/net48"
+rm -rf "$tests_bin"/C:*
+bash "$root/stubs/windows-paths.sh" "$tests_bin"
+mkdir -p "$root/.run" && cd "$root/.run"
 export http_proxy=http://127.0.0.1:$port XDG_CONFIG_HOME="$root/.run/broker-test/xdg" MONO_IOMAP=all
 runner=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 set +e

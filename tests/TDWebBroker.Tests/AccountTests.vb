@@ -5,7 +5,7 @@ Public Class AccountTests
     Public Sub AccountSummaryListsTheBrokersAccounts()
         ProgramFixture.Ui(Sub()
                               Account.AccountList.Clear()
-                              DataCommunWith_C.MainForm.btnGetAccountSummary.PerformClick()
+                              ProgramFixture.OtherTab().btnGetAccountSummary.PerformClick()
                           End Sub)
         ProgramFixture.Ui(Sub()
                               Assert.Equal({"TD_51234567", "TD_51234575"}, Account.AccountList.Select(Function(a) a.AccountName))
@@ -22,7 +22,7 @@ Public Class AccountTests
     Public Sub HoldingsOfOneAccountThenOfAll()
         ProgramFixture.ResetAccounts()
         ProgramFixture.Ui(Sub()
-                              DataCommunWith_C.MainForm.CmbAccount.Text = "51234567"
+                              ProgramFixture.OtherTab().CmbAccount.Text = "51234567"
                               DataCommunWith_C.MainForm.BtnGetHoldings.PerformClick()
                           End Sub)
         ProgramFixture.Ui(Sub()
@@ -49,7 +49,7 @@ Public Class AccountTests
         ProgramFixture.Ui(Sub()
                               DataCommunWith_C.MainForm.WebView2_Broker.Source = New Uri(TDUrl_Holdings & "51234575")
                               GeneralFunctions.Delay(2000)
-                              DataCommunWith_C.MainForm.BtnGetAccountHolding.PerformClick()
+                              ProgramFixture.OtherTab().BtnGetAccountHolding.PerformClick()
                               Assert.Equal({"TD_51234575"}, Account.AllAccountHoldingList.Select(Function(h) h.AccountName).Distinct)
                           End Sub)
     End Sub
@@ -64,7 +64,7 @@ Public Class AccountTests
                               Account.AccountList.Clear()
                               Account.AllAccountOrderList.Clear()
                               TD_AccountSummary.GetAccountSummaryTD_Http()
-                              DataCommunWith_C.MainForm.CmbAccount.Text = "51234575"
+                              ProgramFixture.OtherTab().CmbAccount.Text = "51234575"
                               DataCommunWith_C.MainForm.BtnGetAccountOrders.PerformClick()
                               Dim Usd As AccountClass = Account.GetAccountFromName("TD_51234575")
                               Assert.True(Usd.OrderScanned)

@@ -4,14 +4,14 @@
 ''' loop as the program's own would. The broker stand-in runs beside it (tests/run.sh).
 ''' </summary>
 Public Class ProgramFixture
-    Public Const DataDir As String = "C:\Stock\AtomBrokerData\"
+    Public Const DataDir As String = "C:/Stock/AtomBrokerData/"
     Public Shared Host As Control
     Public Shared Platform As TcpListener
 
     Public Sub New()
-        Directory.CreateDirectory(DataDir & "TD_CA")
-        For Each FileName As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data"))
-            File.Copy(FileName, DataDir & "TD_CA\" & Path.GetFileName(FileName), True)
+        ' The runner works in the tests' folder, where tests/run.sh made the program's data folder anew.
+        For Each FileName As String In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(GetType(ProgramFixture).Assembly.Location), "Data"))
+            File.Copy(FileName, DataDir & "TD_CA/" & Path.GetFileName(FileName), True)
         Next
         Platform = New TcpListener(IPAddress.Loopback, 0)
         Platform.Start()
@@ -22,6 +22,7 @@ Public Class ProgramFixture
                                        Host = New Control()
                                        Dim CreateHandle As IntPtr = Host.Handle
                                        Ready.Set()
+                                       AddHandler Application.ThreadException, Sub(sender, e) Console.WriteLine("On the program's thread: " & e.Exception.ToString)
                                        Application.Run()
                                    End Sub)
         UiThread.SetApartmentState(ApartmentState.STA)
@@ -62,6 +63,14 @@ Public Class ProgramFixture
 
     Public Shared Function Main() As FrmTDWeb
         Return Ui(Function() DataCommunWith_C.MainForm)
+    End Function
+
+    ''' <summary>
+    ''' The main form with its Other tab shown, as a user opens it to reach the buttons there.
+    ''' </summary>
+    Public Shared Function OtherTab() As FrmTDWeb
+        DataCommunWith_C.MainForm.TabControl1.SelectedTab = DataCommunWith_C.MainForm.TabPage_Other
+        Return DataCommunWith_C.MainForm
     End Function
 
     Public Shared Sub WaitUntil(ByVal Condition As Func(Of Boolean), ByVal What As String, Optional ByVal Seconds As Integer = 30)
