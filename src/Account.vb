@@ -24,7 +24,7 @@ Module Account
     ''' <summary>
     ''' How long the program waits, pumping messages, for the browser to load a page.
     ''' </summary>
-    Public PageLoadWait As Long = 2000
+    Private Const PageLoadWait As Long = 2000
 
     ''' <summary>
     ''' The account of that name; one not yet listed is added to AccountList.
