@@ -16,7 +16,7 @@ export http_proxy=http://127.0.0.1:$port XDG_CONFIG_HOME="$root/.run/broker-test
 runner=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 set +e
 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" \
-  "$root/tests/TDWebBroker.Tests/bin/Release/net48/TDWebBroker.Tests.dll" -noappdomain -parallel none | tee xunit.log
+  "$tests_bin/TDWebBroker.Tests.dll" -noappdomain -parallel none | tee xunit.log
 status=${PIPESTATUS[0]}
 set -e
 summary=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*' xunit.log | tail -n 1)
