@@ -308,6 +308,8 @@ Module DataCommunWith_C
                 If cliSocket IsNot Nothing Then
                     Try
                         Dim count As Integer = cliSocket.Receive(bytes)
+                        ' 0 bytes: the platform has closed the connection, so nothing more will come.
+                        If count = 0 Then Exit While
                         tmpStr = System.Text.Encoding.UTF8.GetString(bytes, 0, count)
                         ProcessRTMsg(tmpStr)
                     Catch ex As Exception

@@ -36,9 +36,11 @@ Public Class FrmOrderModify
     End Sub
 
     Private Sub FrmModifyOrder_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Cancel the close and hide instead, so this form instance stays alive for the next
-        ' modification.
-        e.Cancel = True
-        Me.Hide()
+        ' A close by the user is cancelled and the form hidden instead, so this form instance stays
+        ' alive for the next modification; an application exit or shutdown closes it.
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
 End Class

@@ -1,11 +1,13 @@
 Public Class FrmOrderNew
     ''' <summary>
-    ''' Any close request is cancelled and the form only hidden, so this instance and its entered
-    ''' values survive for the next Show.
+    ''' A close by the user is cancelled and the form only hidden, so this instance and its entered
+    ''' values survive for the next Show; an application exit or shutdown closes it.
     ''' </summary>
     Private Sub FrmOrderNew_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
 
     Private Sub BtnSendOrder_Click(sender As Object, e As EventArgs) Handles BtnSendOrder.Click

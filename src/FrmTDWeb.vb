@@ -58,6 +58,8 @@ Public Class FrmTDWeb
     ''' not lose them.
     ''' </summary>
     Private Sub frmTDWeb_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Unchecking ends the auto-refresh loop, which would otherwise outlive the window.
+        ChkAutoRefresh.Checked = False
         InitializeTDBroker.SaveFormAndControlSettings("C:\Stock\AtomBrokerData\WindowSettings.txt")
         FileProcess.SaveHoldingToFile()
         FileProcess.SaveOrdersToFile()
@@ -79,12 +81,15 @@ Public Class FrmTDWeb
 
     Private Sub btnGo_Click(sender As Object, e As EventArgs) Handles btnGo.Click
         UrlStr = txtUrl.Text.Trim()
+        ' An address typed without a scheme is taken as https, as a browser's address bar does.
+        If InStr(UrlStr, "://") <= 0 Then UrlStr = "https://" & UrlStr
         WebView2_Broker.Source = New Uri(UrlStr)
     End Sub
 
     Private Sub txtUrl_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtUrl.KeyPress
         If e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Return) Then
             UrlStr = txtUrl.Text.Trim()
+            If InStr(UrlStr, "://") <= 0 Then UrlStr = "https://" & UrlStr
             WebView2_Broker.Source = New Uri(UrlStr)
         End If
     End Sub
@@ -133,9 +138,9 @@ Public Class FrmTDWeb
     End Sub
 
     Private Sub BtnDisconnect_Click(sender As Object, e As EventArgs) Handles BtnDisconnect.Click
-        ' MyDataSocket is only created by InitializeSocket_C. Disconnecting before any connect
-        ' reaches a Nothing reference.
-        DataCommunWith_C.MyDataSocket.CloseSockets()
+        ' MyDataSocket is only created by InitializeSocket_C, so before any connect there is nothing
+        ' to close.
+        If DataCommunWith_C.MyDataSocket IsNot Nothing Then DataCommunWith_C.MyDataSocket.CloseSockets()
         BtnConnect.Enabled = True
     End Sub
 
@@ -161,14 +166,19 @@ Public Class FrmTDWeb
     End Sub
 
     ''' <summary>
-    ''' This loop only ends when ChkAutoRefresh is unchecked. Next(300, 600) * 1000 gives 300000 to
-    ''' 599000; if Delay counts milliseconds, that is about five to ten minutes between refreshes.
+    ''' This loop ends when ChkAutoRefresh is unchecked, as closing the window does; the wait between
+    ''' refreshes ends then too. Next(300, 600) * 1000 gives 300000 to 599000; if Delay counts
+    ''' milliseconds, that is about five to ten minutes between refreshes.
     ''' </summary>
     Private Sub RefreshHoldingAndOrders()
         Do While ChkAutoRefresh.Checked
-            GeneralFunctions.Delay(GeneralFunctions.MyRndWebRefresh.Next(300, 600) * 1000)
+            Dim RefreshWait As Long = GeneralFunctions.MyRndWebRefresh.Next(300, 600) * 1000
+            Dim WaitStart As Long = System.Environment.TickCount
+            Do While ChkAutoRefresh.Checked And System.Environment.TickCount - WaitStart < RefreshWait
+                GeneralFunctions.Delay(100)
+            Loop
             ' Nothing is fetched until at least one account is known.
-            If Account.AccountList.Count > 0 Then
+            If ChkAutoRefresh.Checked And Account.AccountList.Count > 0 Then
                 Account.GetAccountHoldingAndOrders("ALL")
             End If
         Loop

@@ -3,7 +3,7 @@ Option Compare Text
 Module GeneralFunctions
 
     Public MyRnd As New System.Random()
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Public MyRndSleep As New System.Random() '------Random TImer Interval------
     Public MyRndWebRefresh As New System.Random() '------Random TImer Interval------

@@ -38,10 +38,13 @@ Friend Class PCompare(Of T)
 
         'Sort the Ascending condition
         If sortDir = System.ComponentModel.ListSortDirection.Ascending Then
-            ' The numeric order is used only when both values parse. Otherwise the raw strings are
-            ' compared. Descending order swaps the arguments.
+            ' The numeric order is used only when both values parse; a number sorts before text, so
+            ' the order stays consistent. Otherwise the raw strings are compared. Descending order
+            ' swaps the arguments.
             If IsNumeric(xVal) And IsNumeric(yVal) Then
                 Return Collections.Comparer.Default.Compare(CDbl(xVal), CDbl(yVal))
+            ElseIf IsNumeric(xVal) Or IsNumeric(yVal) Then
+                Return If(IsNumeric(xVal), -1, 1)
             Else
                 Return Collections.Comparer.Default.Compare(xVal, yVal)
             End If
@@ -50,6 +53,8 @@ Friend Class PCompare(Of T)
             'Sort the Descending condition
             If IsNumeric(xVal) And IsNumeric(yVal) Then
                 Return Collections.Comparer.Default.Compare(CDbl(yVal), CDbl(xVal))
+            ElseIf IsNumeric(xVal) Or IsNumeric(yVal) Then
+                Return If(IsNumeric(yVal), -1, 1)
             Else
                 Return Collections.Comparer.Default.Compare(yVal, xVal)
             End If

@@ -58,9 +58,8 @@ Public Module TDInfoHttp
         beginH3 = InStr(1, code, divBegin)
         beginPos = beginH3 + lengthOfDiv
 
-        ' The search for divEnd starts one character after beginPos, so an end marker starting
-        ' exactly at beginPos is not matched.
-        endDiv = InStr(beginPos + 1, code, divEnd)
+        ' The search for divEnd starts at beginPos, so an end marker right after divBegin gives "".
+        endDiv = InStr(beginPos, code, divEnd)
 
         If endDiv = 0 Then
             Return ""

@@ -30,7 +30,7 @@ Module TDInfoWeb
 
         ' Returning here leaves the existing holdings untouched and sends nothing.
         If AccountHoldingWebStr.Length <= 0 Then Exit Sub
-        If InStr(AccountHoldingWebStr, "There are no holdings in your account", CompareMethod.Text) > 0 Then Exit Sub
+        Dim NoHoldings As Boolean = InStr(AccountHoldingWebStr, "There are no holdings in your account", CompareMethod.Text) > 0
 
         ' The account is keyed as "TD_" plus the number on the page label; holdings and orders are
         ' matched by that name.
@@ -56,10 +56,11 @@ Module TDInfoWeb
         With TDAccount
             .Currency = GeneralFunctions.Get_Value(AccountHoldingWebStr, "class=""td-wb-account-label__desc""><span", ">", "<")
             .AccountType = GeneralFunctions.Get_Value(AccountHoldingWebStr, "<span _ngcontent", ">", "<")
-            ' Strips the currency code, line breaks and spaces, e.g. "12,345.67 CAD" becomes
-            ' "12,345.67".
+            ' Strips the currency code (CAD or USD), line breaks and spaces, e.g. "12,345.67 CAD"
+            ' becomes "12,345.67".
             .NetEquity = GeneralFunctions.Get_Value(AccountHoldingWebStr, "class=""td-wb-account-totals__total-balance-amount", ">", "<").
                 Replace("CAD", "").
+                Replace("USD", "").
                 Replace(vbCrLf, "").
                 Replace(" ", "")
             .Cash = GeneralFunctions.Get_Value(AccountHoldingWebStr, ">Cash Balance</div><div", ">", "<")
@@ -67,8 +68,11 @@ Module TDInfoWeb
             .PositonCost = GeneralFunctions.Get_Value(AccountHoldingWebStr, "class=""td-wb-holdings-di-totals__value td-wb-holdings-di-totals__value--book", ">", "<")
 
         End With
+        ' With no holdings left, the sweep removes every holding of this account and the empty list is sent.
+        If NoHoldings Then GoTo XXX
         pos = InStr(AccountHoldingWebStr, ">% of Portfolio<", CompareMethod.Text)
-        ' Leaving here skips the sweep and the send, and the flags set above stay on.
+        ' Leaving here skips the sweep and the send, and the flags set above stay on; the sweep of the
+        ' all-accounts list only removes holdings of the account it reads.
         If pos <= 0 Then
             Exit Sub
         End If
@@ -115,7 +119,9 @@ Module TDInfoWeb
                     .Status = ""
                 End If
 
-                .Status = GeneralFunctions.Get_Value(tempStr, "class=""ng-star-inserted", ">", "<")
+                ' The status cell is read to step past it; a halted row keeps "Halted".
+                Dim StatusCell As String = GeneralFunctions.Get_Value(tempStr, "class=""ng-star-inserted", ">", "<")
+                If pos <= 0 Then .Status = StatusCell
                 .TotalQty = GeneralFunctions.CleanStr(GeneralFunctions.Get_Value(tempStr, "class=""ng-star-inserted", ">", "<"))
                 .SettledQty = ""
                 .PendingQty = ""
@@ -142,6 +148,7 @@ Module TDInfoWeb
 
         Next
 
+XXX:
         ' Walk backwards so RemoveAt does not shift the indices still to be visited.
         For i = TDAccount.AccountHoldingList.Count - 1 To 0 Step -1
             If TDAccount.AccountHoldingList(i).NeedDelete Then
@@ -150,7 +157,7 @@ Module TDInfoWeb
             End If
         Next
         For i = Account.AllAccountHoldingList.Count - 1 To 0 Step -1
-            If Account.AllAccountHoldingList(i).NeedDelete Then
+            If Account.AllAccountHoldingList(i).NeedDelete And Account.AllAccountHoldingList(i).AccountName = AccountStr Then
 
                 Account.AllAccountHoldingList.RemoveAt(i)
             End If
@@ -353,7 +360,7 @@ XXX:
             End If
         Next
         For i As Integer = Account.AllAccountOrderList.Count - 1 To 0 Step -1
-            If Account.AllAccountOrderList(i).NeedDelete Then
+            If Account.AllAccountOrderList(i).NeedDelete And Account.AllAccountOrderList(i).AccountName = AccountStr Then
                 Account.AllAccountOrderList.RemoveAt(i)
             End If
         Next

@@ -115,10 +115,11 @@ Module WebFunctions
         Dim CookieValue As String = ""
         Dim j As Integer
 
+        Dim hRsps As HttpWebResponse = Nothing
         Try
             ' GetResponse throws for error status codes as well, so any non-success reply takes
             ' the logout path.
-            Dim hRsps As HttpWebResponse = hRqst.GetResponse
+            hRsps = hRqst.GetResponse
             RspStream = hRsps.GetResponseStream()
             RspStr = DecompressRspStream(RspStream, hRsps.ContentEncoding)
             tmpRspStr = hRsps.GetResponseHeader("Set-Cookie")
@@ -127,6 +128,10 @@ Module WebFunctions
             hRsps.Close()
             Return RspStr
         Catch ex As Exception
+            ' The response, or the one an error status brings in the WebException, is closed so
+            ' that its connection is freed for later requests.
+            If TypeOf ex Is WebException Then hRsps = CType(ex, WebException).Response
+            If hRsps IsNot Nothing Then hRsps.Close()
             ' Logout_Msg_Sent makes only the first failure show a box and notify the platform;
             ' later failures just return an empty string.
             If Not BK.Logout_Msg_Sent Then
@@ -185,8 +190,8 @@ Module WebFunctions
         ' A combined Set-Cookie header separates cookies with commas, but Expires dates also hold
         ' a comma after the weekday. That comma is swapped for "^^" so the split below yields one
         ' piece per cookie. For example, "a=1; Expires=Fri, 11 Jan 2019 06:47:54 GMT, b=2" splits
-        ' into two pieces. "day," covers full weekday names.
-        Str_Set_Cookie = Str_Set_Cookie.Replace("Expires=Mon,", "Expires=Mon^^").Replace("Expires=Tue,", "Expires=Tue^^").Replace("Expires=Wed,", "Expires=Wed^^").Replace("Expires=Thu,", "Expires=Thu^^").Replace("Expires=Fri,", "Expires=Fri^^").Replace("Expires=Sat,", "Expires=Sat^^").Replace("Expires=Sun,", "Expires=Sun^^").Replace("day,", "day^^")
+        ' into two pieces. The attribute name may be in any case, the weekday short or full.
+        Str_Set_Cookie = Regex.Replace(Str_Set_Cookie, "(expires=[a-z]+),", "$1^^", RegexOptions.IgnoreCase)
 
         Strs = Split(Str_Set_Cookie, ",")
         Dim tmpInt = Strs.Count

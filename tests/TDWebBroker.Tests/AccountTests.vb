@@ -100,14 +100,28 @@ Public Class AccountTests
 
                               Page = HoldingPage & "There are no holdings in your account"
                               TDInfoWeb.GetAccountHoldingTD_Web(Page)
-                              Assert.Equal(2, Acc.AccountHoldingList.Count)
+                              Assert.Empty(Acc.AccountHoldingList)
+                              Assert.DoesNotContain(Account.AllAccountHoldingList, Function(h) h.AccountName = "TD_90000001")
 
                               Page = HoldingPage & String.Format(HoldingRow, "BBB")
                               TDInfoWeb.GetAccountHoldingTD_Web(Page)
                               Assert.Equal({"BBB"}, Acc.AccountHoldingList.Select(Function(h) h.Symbol))
                               Assert.Equal({"BBB"}, Account.AllAccountHoldingList.Where(Function(h) h.AccountName = "TD_90000001").Select(Function(h) h.Symbol))
                               Assert.False(Acc.AccountHoldingList(0).NeedDelete)
+
+                              ' A page without the holdings table, then another account's page, leave this account's holdings.
+                              Page = HoldingPage.Replace("<table><th>% of Portfolio</th>", "")
+                              TDInfoWeb.GetAccountHoldingTD_Web(Page)
+                              Page = HoldingPage.Replace("90000001", "90000003") & String.Format(HoldingRow, "CCC")
+                              TDInfoWeb.GetAccountHoldingTD_Web(Page)
+                              Assert.Equal({"BBB"}, Account.AllAccountHoldingList.Where(Function(h) h.AccountName = "TD_90000001").Select(Function(h) h.Symbol))
                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TextBetweenMarkersMayBeEmpty()
+        Assert.Equal("", TDInfoHttp.GetByDiv2("a<b></b>c<b>x</b>", "<b>", "</b>"))
+        Assert.Equal("xy", TDInfoHttp.GetByDiv2("a<b>xy</b>", "<b>", "</b>"))
     End Sub
 
     Private Const OrderPage As String = "<span ng-bind=""$ctrl.account.number"">90000002</span><div>Showing Orders 1 - 2</div>{0}<div>Showing Orders 1 - 2</div>"

@@ -22,6 +22,8 @@ Public Class PlatformTests
     Public Sub ConnectWithNoPlatformListeningShowsTheError()
         ProgramFixture.Ui(Sub()
                               Dim Form As FrmTDWeb = DataCommunWith_C.MainForm
+                              DataCommunWith_C.MyDataSocket = Nothing
+                              Form.BtnDisconnect.PerformClick()
                               Dim Closed As New TcpListener(IPAddress.Loopback, 0)
                               Closed.Start()
                               Form.TxtPort.Text = CType(Closed.LocalEndpoint, IPEndPoint).Port.ToString
@@ -32,6 +34,18 @@ Public Class PlatformTests
                               Assert.Contains("Error: Cannot connect to server. Please try later.", Form.ListBoxCommute.Items.Cast(Of String))
                               Assert.True(Form.BtnConnect.Enabled)
                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub APlatformThatClosesWithoutExitLeavesTheProgramIdle()
+        Dim Accepting As Task(Of TcpClient) = ProgramFixture.Platform.AcceptTcpClientAsync()
+        ProgramFixture.Ui(Sub() DataCommunWith_C.MainForm.BtnConnect.PerformClick())
+        Assert.True(Accepting.Wait(10000), "the program connects to the platform")
+        Accepting.Result.Close()
+        Thread.Sleep(500)
+        Dim Before As TimeSpan = System.Diagnostics.Process.GetCurrentProcess().TotalProcessorTime
+        Thread.Sleep(2000)
+        Assert.True((System.Diagnostics.Process.GetCurrentProcess().TotalProcessorTime - Before).TotalSeconds < 1, "the program rests once the platform has closed")
     End Sub
 
     <Fact>

@@ -4,6 +4,8 @@ Public Class StartAndBrowseTests
     <Fact>
     Public Sub StartRestoresAppSettingsAndWindowSettingsAndTakesTheBrokersCookies()
         Dim Form As FrmTDWeb = ProgramFixture.Main()
+        ' Checking AutoRefresh, as a click does, loops inside its handler; closing the window ends the loop.
+        Dim Refreshing As IAsyncResult = ProgramFixture.Host.BeginInvoke(New Action(Sub() Form.ChkAutoRefresh.CheckState = CheckState.Checked))
         ProgramFixture.Ui(Sub()
                               Assert.Equal("127.0.0.1", Form.TxtIP.Text)
                               Assert.Equal(ProgramFixture.PlatformPort().ToString, Form.TxtPort.Text)
@@ -12,6 +14,7 @@ Public Class StartAndBrowseTests
                               Form.SetBounds(40, 30, 1000, 700)
                               Form.Close()
                           End Sub)
+        Assert.True(Refreshing.AsyncWaitHandle.WaitOne(5000), "closing the window ends the auto-refresh loop")
         Assert.Contains("FrmTDWeb^^^^Form^^^^40^^^^30^^^^1000^^^^700", File.ReadAllText(ProgramFixture.DataDir & "WindowSettings.txt"))
 
         ' As a new start of the program would, the closed window is gone from the registered forms.
@@ -31,6 +34,9 @@ Public Class StartAndBrowseTests
                               BK.CookieCollection = New CookieCollection
                               BK.CookieStr = ""
                               BK.XSRF_TOKEN = ""
+                              Form.txtUrl.Text = "www.td.com"
+                              Form.btnGo.PerformClick()
+                              Assert.Equal("https://www.td.com/", Form.WebView2_Broker.Source.ToString)
                               Form.txtUrl.Text = "https://webbroker.td.com/"
                               Form.btnGo.PerformClick()
                               GeneralFunctions.Delay(2000)
@@ -42,6 +48,14 @@ Public Class StartAndBrowseTests
                               Assert.Matches("^(wb_session|XSRF-TOKEN)=\w+; (wb_session|XSRF-TOKEN)=\w+$", BK.CookieStr)
                               Assert.Contains("XSRF-TOKEN=" & BK.XSRF_TOKEN, BK.CookieStr)
                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SetCookieHeadersGiveEachCookieItsExpiry()
+        Dim Broker As New Class_Broker
+        WebFunctions.GetCookiesFromHeaders("a=1; path=/; expires=Fri, 11 Jan 2030 06:47:54 GMT, b=2; Expires=Tuesday, 15 Jan 2030 06:47:54 GMT", "asdfd", Broker, "")
+        Assert.Equal("a=1; b=2", Broker.CookieStr)
+        Assert.Equal({11, 15}, Broker.CookieCollection.Cast(Of Cookie).Select(Function(c) c.Expires.ToUniversalTime.Day))
     End Sub
 
 End Class
