@@ -130,7 +130,7 @@ Module WebFunctions
         Catch ex As Exception
             ' The response, or the one an error status brings in the WebException, is closed so
             ' that its connection is freed for later requests.
-            If TypeOf ex Is WebException Then hRsps = CType(ex, WebException).Response
+            If hRsps Is Nothing AndAlso TypeOf ex Is WebException Then hRsps = CType(ex, WebException).Response
             If hRsps IsNot Nothing Then hRsps.Close()
             ' Logout_Msg_Sent makes only the first failure show a box and notify the platform;
             ' later failures just return an empty string.
