@@ -56,7 +56,7 @@ Public Class PlatformTests
                               Account.AllAccountOrderList.Clear()
                           End Sub)
         Dim Accepting As Task(Of TcpClient) = ProgramFixture.Platform.AcceptTcpClientAsync()
-        ' The click stays in the auto-refresh loop, which goes on pumping the program's messages.
+        ' The click runs on the program's thread while this one waits for the connection.
         ProgramFixture.Host.BeginInvoke(New Action(Sub() DataCommunWith_C.MainForm.btnGetAccountInfo.PerformClick()))
         Assert.True(Accepting.Wait(90000), "the program connects to the platform")
         ProgramFixture.WaitUntil(Function() DataCommunWith_C.MainForm.ChkAutoRefresh.Checked, "auto-refresh on")
