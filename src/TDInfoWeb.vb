@@ -69,7 +69,7 @@ Module TDInfoWeb
 
         End With
         ' With no holdings left, the sweep removes every holding of this account and the empty list is sent.
-        If NoHoldings Then GoTo XXX
+        If NoHoldings Then GoTo Sweep
         pos = InStr(AccountHoldingWebStr, ">% of Portfolio<", CompareMethod.Text)
         ' Leaving here skips the sweep and the send, and the flags set above stay on; the sweep of the
         ' all-accounts list only removes holdings of the account it reads.
@@ -80,17 +80,17 @@ Module TDInfoWeb
         AccountHoldingWebStr = Mid(AccountHoldingWebStr, pos)
 
 
-        Dim DataStr0() As String
+        Dim HoldingRows() As String
         ' Element 0 is the text before the first row, so the loop starts at 1 and each later piece
         ' is one holding.
-        DataStr0 = Split(AccountHoldingWebStr, "Holdings Details")
+        HoldingRows = Split(AccountHoldingWebStr, "Holdings Details")
         Dim tempStr As String
         Dim myholdclass As HoldingClass
 
         Dim tmpInt As Integer
 
-        For i = 1 To DataStr0.Length - 1
-            tempStr = DataStr0(i)
+        For i = 1 To HoldingRows.Length - 1
+            tempStr = HoldingRows(i)
             myholdclass = New HoldingClass
             With myholdclass
                 .AccountName = AccountStr
@@ -148,7 +148,7 @@ Module TDInfoWeb
 
         Next
 
-XXX:
+Sweep:
         ' Walk backwards so RemoveAt does not shift the indices still to be visited.
         For i = TDAccount.AccountHoldingList.Count - 1 To 0 Step -1
             If TDAccount.AccountHoldingList(i).NeedDelete Then
@@ -187,7 +187,7 @@ XXX:
         Dim myAccount As Account.AccountClass = Account.GetAccountFromName(AccountStr)
 
         ' Same flag-then-sweep scheme as for holdings: orders not seen again are removed after
-        ' label XXX.
+        ' label Sweep.
         For Each myOrder In Account.AllAccountOrderList
             If myOrder.AccountName = AccountStr Then
                 myOrder.NeedDelete = True
@@ -203,7 +203,7 @@ XXX:
         ' Text compare ignores case. With no orders the jump goes straight to the sweep, so every
         ' order of this account is removed and an empty list is sent.
         If InStr(StrOrderStatusWeb, "no open Or filled orders To view at this time", CompareMethod.Text) > 0 Then
-            GoTo XXX
+            GoTo Sweep
         End If
 
         pos = InStr(StrOrderStatusWeb, ">Showing Orders")
@@ -214,97 +214,97 @@ XXX:
         StrOrderStatusWeb = Mid(StrOrderStatusWeb, 1, posEnd - 1)
 
 
-        Dim DataStr0() As String
+        Dim OrderRows() As String
         ' Element 0 is the text before the first order, so the loop starts at 1.
-        DataStr0 = Split(StrOrderStatusWeb, "row.extendedTerms.orderAction") 'Sell Buy Cancel Replace
+        OrderRows = Split(StrOrderStatusWeb, "row.extendedTerms.orderAction") 'Sell Buy Cancel Replace
 
-        Dim DataRowForCurrency As String
+        Dim OrderRow As String
 
         Dim endPos As Integer
 
-        Dim CurrencyBeforeDay As String
-        Dim CurrencyAfterDay As String
+        Dim BidPrice As String
+        Dim AskPrice As String
 
-        For i As Integer = 1 To DataStr0.Length - 1
-            DataRowForCurrency = DataStr0(i)
+        For i As Integer = 1 To OrderRows.Length - 1
+            OrderRow = OrderRows(i)
 
             NewOrder = New OrderClass
             With NewOrder
                 .OrderBroker = "TD"
                 .AccountName = AccountStr
-                .OrderAction = GeneralFunctions.Get_Value(DataRowForCurrency, ">", ">", "<")
+                .OrderAction = GeneralFunctions.Get_Value(OrderRow, ">", ">", "<")
 
 
-                .ExChange = GeneralFunctions.Get_Value(DataRowForCurrency, "ctrl.valueDefined()"">", ">", "<")
-                .Symbol = GeneralFunctions.Get_Value(DataRowForCurrency, "row.security.type", ">", "<")
+                .ExChange = GeneralFunctions.Get_Value(OrderRow, "ctrl.valueDefined()"">", ">", "<")
+                .Symbol = GeneralFunctions.Get_Value(OrderRow, "row.security.type", ">", "<")
                 .Description = ""
 
                 ' Each cut moves the row past a marker, so later lookups only see what follows it;
                 ' Bid must be read before Ask, and the fields below come after Ask.
-                pos = InStr(DataRowForCurrency, ">Bid<", CompareMethod.Text)
-                DataRowForCurrency = Mid(DataRowForCurrency, pos + 6)
-                CurrencyBeforeDay = GeneralFunctions.Get_Value(DataRowForCurrency, "tdWbOrderStatusQuoteController.getBidPrice() | renderCurrency", ">", "<")
+                pos = InStr(OrderRow, ">Bid<", CompareMethod.Text)
+                OrderRow = Mid(OrderRow, pos + 6)
+                BidPrice = GeneralFunctions.Get_Value(OrderRow, "tdWbOrderStatusQuoteController.getBidPrice() | renderCurrency", ">", "<")
 
-                pos = InStr(DataRowForCurrency, ">Ask<", CompareMethod.Text)
-                DataRowForCurrency = Mid(DataRowForCurrency, pos + 6)
-                CurrencyAfterDay = GeneralFunctions.Get_Value(DataRowForCurrency, "tdWbOrderStatusQuoteController.getAskPrice() | renderCurrency", ">", "<")
+                pos = InStr(OrderRow, ">Ask<", CompareMethod.Text)
+                OrderRow = Mid(OrderRow, pos + 6)
+                AskPrice = GeneralFunctions.Get_Value(OrderRow, "tdWbOrderStatusQuoteController.getAskPrice() | renderCurrency", ">", "<")
 
                 ' Stored as "bid/ask", e.g. "1.23/1.25".
-                .BidAsk = CurrencyBeforeDay & "/" & CurrencyAfterDay
+                .BidAsk = BidPrice & "/" & AskPrice
 
 
                 ' Collapsed rows show no type or price here; "UNKNOWN" sends them to the fallback
                 ' parse further down.
-                If 0 < InStr(DataRowForCurrency, ">Expand For details<", CompareMethod.Binary) Then
+                If 0 < InStr(OrderRow, ">Expand For details<", CompareMethod.Binary) Then
                     .OrderType = "UNKNOWN"
                     .OrderPrice = "UNKNOWN"
                 Else
-                    .OrderType = GeneralFunctions.Get_Value(DataRowForCurrency, "row.extendedTerms.triggerIndicator", ">", "<")
+                    .OrderType = GeneralFunctions.Get_Value(OrderRow, "row.extendedTerms.triggerIndicator", ">", "<")
 
-                    .OrderPrice = GeneralFunctions.CleanStr(GeneralFunctions.Get_Value(DataRowForCurrency, "row.originalPriceType", ">", "<"))
+                    .OrderPrice = GeneralFunctions.CleanStr(GeneralFunctions.Get_Value(OrderRow, "row.originalPriceType", ">", "<"))
                 End If
 
 
                 ' ">Cancel<" is tested first and taken as good-till-cancelled; ">Day<" only
                 ' applies when it is absent.
-                If 0 < InStr(DataRowForCurrency, ">Cancel<", CompareMethod.Binary) Then
+                If 0 < InStr(OrderRow, ">Cancel<", CompareMethod.Binary) Then
                     .Duration = "GTC"
-                ElseIf 0 < InStr(DataRowForCurrency, ">Day<", CompareMethod.Binary) Then
+                ElseIf 0 < InStr(OrderRow, ">Day<", CompareMethod.Binary) Then
                     .Duration = "Day"
                 Else
                     .Duration = ""
                 End If
 
 
-                pos = InStr(DataRowForCurrency, ".goodTillDate | renderDate")
+                pos = InStr(OrderRow, ".goodTillDate | renderDate")
                 If pos = 0 Then
                     .OrderExpireDate = ""
                 Else
 
-                    Dim ddd1 As String = GeneralFunctions.Get_Value(DataRowForCurrency, ".goodTillDate | renderDate", ">", "<")
-                    ddd1 = Replace(Replace(ddd1, "(", ""), ")", "")
-                    .OrderExpireDate = ddd1
+                    Dim GoodTillDate As String = GeneralFunctions.Get_Value(OrderRow, ".goodTillDate | renderDate", ">", "<")
+                    GoodTillDate = Replace(Replace(GoodTillDate, "(", ""), ")", "")
+                    .OrderExpireDate = GoodTillDate
                 End If
 
-                Dim SubDate1 As String = GeneralFunctions.Get_Value(DataRowForCurrency, "row.submissionDate | renderDate", ">", "<")
-                Dim SubTime1 As String = GeneralFunctions.Get_Value(DataRowForCurrency, "row.submissionDate | renderTimestamp", ">", "<").Replace("ET", "").Trim
+                Dim SubmitDate As String = GeneralFunctions.Get_Value(OrderRow, "row.submissionDate | renderDate", ">", "<")
+                Dim SubmitTime As String = GeneralFunctions.Get_Value(OrderRow, "row.submissionDate | renderTimestamp", ">", "<").Replace("ET", "").Trim
 
                 ' CDate parses with the current culture and raises an error when date and time do
                 ' not form a valid value.
-                Dim SubDataTime1 As Date = CDate(SubDate1 + " " + SubTime1)
-                .OrderSubmitTime = SubDataTime1.ToString("yyyyMMdd HH:mm:ss")
+                Dim SubmitDateTime As Date = CDate(SubmitDate + " " + SubmitTime)
+                .OrderSubmitTime = SubmitDateTime.ToString("yyyyMMdd HH:mm:ss")
 
 
-                .OrderStatus = GeneralFunctions.Get_Value(DataRowForCurrency, "getClassesForStatus", ">", "<")
-                .QtyFilled = GeneralFunctions.CleanStr(GeneralFunctions.Get_Value(DataRowForCurrency, "showQuantityFillInfo()", "span>", "<"))
-                .QtyOrder = GeneralFunctions.CleanStr(GeneralFunctions.Get_Value(DataRowForCurrency, "tdWbInputDollarPercent.FILL_OF", "/span>", "<"))
+                .OrderStatus = GeneralFunctions.Get_Value(OrderRow, "getClassesForStatus", ">", "<")
+                .QtyFilled = GeneralFunctions.CleanStr(GeneralFunctions.Get_Value(OrderRow, "showQuantityFillInfo()", "span>", "<"))
+                .QtyOrder = GeneralFunctions.CleanStr(GeneralFunctions.Get_Value(OrderRow, "tdWbInputDollarPercent.FILL_OF", "/span>", "<"))
 
 
                 ' Filled price is read only when the row contains "> at <"; otherwise it stays
                 ' empty.
-                pos = InStr(DataRowForCurrency, "> at <")
+                pos = InStr(OrderRow, "> at <")
                 If pos > 0 Then
-                    .AvgFilledPrice = GeneralFunctions.CleanStr(GeneralFunctions.Get_Value(DataRowForCurrency, ">", ">", "<"))
+                    .AvgFilledPrice = GeneralFunctions.CleanStr(GeneralFunctions.Get_Value(OrderRow, ">", ">", "<"))
                 Else
                     .AvgFilledPrice = ""
                 End If
@@ -313,24 +313,24 @@ XXX:
                     ' Fallback: take the text between the first ">" and "<" after each marker.
                     ' Empty text gives "UnKnown", spelled differently from the "UNKNOWN" marker
                     ' above.
-                    pos = InStr(DataRowForCurrency, "triggerIndicator")
-                    DataRowForCurrency = Mid(DataRowForCurrency, pos + 16)
+                    pos = InStr(OrderRow, "triggerIndicator")
+                    OrderRow = Mid(OrderRow, pos + 16)
 
-                    pos = InStr(DataRowForCurrency, ">")
-                    posEnd = InStr(DataRowForCurrency, "<")
+                    pos = InStr(OrderRow, ">")
+                    posEnd = InStr(OrderRow, "<")
                     If posEnd > pos + 1 Then
-                        .OrderType = Mid(DataRowForCurrency, pos + 1, posEnd - pos - 1).Trim
+                        .OrderType = Mid(OrderRow, pos + 1, posEnd - pos - 1).Trim
                     Else
                         .OrderType = "UnKnown"
                     End If
 
-                    pos = InStr(DataRowForCurrency, "isStockLimitPriceDisplayed")
-                    DataRowForCurrency = Mid(DataRowForCurrency, pos + 26)
+                    pos = InStr(OrderRow, "isStockLimitPriceDisplayed")
+                    OrderRow = Mid(OrderRow, pos + 26)
 
-                    pos = InStr(DataRowForCurrency, ">")
-                    posEnd = InStr(DataRowForCurrency, "<")
+                    pos = InStr(OrderRow, ">")
+                    posEnd = InStr(OrderRow, "<")
                     If posEnd > pos + 1 Then
-                        .OrderPrice = GeneralFunctions.CleanStr(Mid(DataRowForCurrency, pos + 1, posEnd - pos - 1).Trim)
+                        .OrderPrice = GeneralFunctions.CleanStr(Mid(OrderRow, pos + 1, posEnd - pos - 1).Trim)
                     Else
                         .OrderPrice = "UnKnown"
                     End If
@@ -352,7 +352,7 @@ XXX:
         Next
 
 
-XXX:
+Sweep:
         For i As Integer = myAccount.AccountOrderList.Count - 1 To 0 Step -1
             If myAccount.AccountOrderList(i).NeedDelete Then
 
