@@ -200,7 +200,6 @@ Public Class FrmTDWeb
     End Sub
 
     Private Sub BtnGetAccountHolding_Click(sender As Object, e As EventArgs) Handles BtnGetAccountHolding.Click
-        Dim selectedaccount As String = "TD_" + CmbAccount.Text.Trim
         Account.GetCurrentWebHoldings()
     End Sub
 
@@ -220,7 +219,6 @@ Public Class FrmTDWeb
     Private Sub BtnTest_Click(sender As Object, e As EventArgs) Handles BtnTest.Click
         WebView2_Broker.ExecuteScriptAsync("document.getElementById('td-wb-dropdown-account-selector').value=5;")
         WebView2_Broker.ExecuteScriptAsync("document.getElementById('td-wb-dropdown-account-selector').change();")
-        Dim testint As Integer = 1
 
     End Sub
 
@@ -280,7 +278,6 @@ Public Class FrmTDWeb
                     s = PublicVar.BK.CookieStr
 
                     If e.Response.Headers.Contains("Location") Then
-                        Dim strStatuscode As Integer = e.Response.StatusCode
                         strLocation = e.Response.Headers.GetHeader("Location")
                     End If
                     If e.Response.Headers.Contains("set-cookie") Then

@@ -12,21 +12,8 @@ Module TDInfoWeb
     Public Sub GetAccountHoldingTD_Web(ByRef AccountHoldingWebStr As String)
         'Symbol,Best_Bid,Best_Ask,Dividen,Description,'Currenc',Acquisition_Date,MKTPrice,PositonCost,PnLUnrealized,PLUnrealized_PCT
         'NeedDelete,NeedUpdate,AccountName,Issuer,Description,Type,ListExChange,SettledQty,PendingQty,UnSettledQty,AvgCost,ACB,MKTPrice,BookValue,MKTValue,PercentPort
-        Dim id As Integer
-        Dim PositonCost As String
-        Dim PLUnrealized As String
-        Dim Status As String
         Dim pos, i As Integer
-        Dim DataRow As String
         Dim TDAccount As Account.AccountClass
-
-        Dim StrPos As Integer
-        Dim DataSettled As Double
-        Dim dataavalb As String
-        Dim OrderCount As Integer
-        Dim OrderIDStr As String
-        Dim OrderVerifierStr As String
-        Dim TdCurrency As String = "TD"
 
         ' Returning here leaves the existing holdings untouched and sends nothing.
         If AccountHoldingWebStr.Length <= 0 Then Exit Sub
@@ -219,8 +206,6 @@ Sweep:
         OrderRows = Split(StrOrderStatusWeb, "row.extendedTerms.orderAction") 'Sell Buy Cancel Replace
 
         Dim OrderRow As String
-
-        Dim endPos As Integer
 
         Dim BidPrice As String
         Dim AskPrice As String

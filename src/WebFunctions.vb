@@ -101,19 +101,7 @@ Module WebFunctions
     Function GetHttpResponse_Broker(ByRef hRqst As HttpWebRequest, ByRef NotLogInMsg As String, ByRef BK As Class_Broker) As String
         Dim RspStr As String = ""
         Dim RspStream As IO.Stream
-        Dim SRReadForm As IO.StreamReader
-        Dim RspSetCookieStr As String = ""
-        Dim CurrCookie_Web As System.Net.Cookie
-        Dim CurrCookieStr As String = ""
-        Dim CookieStr As String = ""
-        Dim Strs() As String
         Dim tmpRspStr As String = ""
-        Dim i As Integer
-        Dim Conti As Boolean
-        Dim NVStrs() As String
-        Dim CookieName As String = ""
-        Dim CookieValue As String = ""
-        Dim j As Integer
 
         Dim hRsps As HttpWebResponse = Nothing
         Try
@@ -147,16 +135,9 @@ Module WebFunctions
 
     Sub GetCookiesFromHeaders(ByRef Str_Set_Cookie As String, ByRef NotLogInMsg As String, ByRef BK As Class_Broker, ByVal WebMsg As String)
         Dim CurrCookieStr As String = ""
-        Dim CurrCookie_Web As Cookie
-        Dim CookieStr As String = ""
         Dim Strs() As String
-        Dim tmpRspStr As String = ""
         Dim i As Integer
-        Dim Conti As Boolean
-        Dim NVStrs() As String
-        Dim CookieName As String = ""
         Dim CookieValue As String = ""
-        Dim j As Integer
 
         ' The not-logged-in text is matched case-insensitively anywhere in the body. When it is
         ' found, no cookies or tokens are read from this response.
@@ -205,8 +186,6 @@ Module WebFunctions
     End Sub
 
     Sub GetCookieFromHeader(ByVal HeaderStr As String, ByRef BK As Class_Broker)
-        Dim CurrCookieStr As String = ""
-        Dim CookieStr As String = ""
         Dim CurrCookie_Web As Cookie
         Dim i As Integer
         Dim Conti As Boolean
@@ -214,7 +193,6 @@ Module WebFunctions
         Dim NVStrs() As String
         Dim CookieName As String = ""
         Dim CookieValue As String = ""
-        Dim j As Integer
 
         ' Blank pieces, and pieces whose first segment has no "=", add no cookie.
         If HeaderStr.Trim.Length <= 0 Then Exit Sub
