@@ -294,7 +294,7 @@ Module DataCommunWith_C
             Try
                 If IsConnected Then
                     Dim buffer() As Byte = System.Text.Encoding.UTF8.GetBytes(msg & EndOfMsg_Send)
-                    Dim aa As Integer = cliSocket.Send(buffer)
+                    cliSocket.Send(buffer)
                 End If
             Catch ex As Exception
 

@@ -14,9 +14,8 @@ Public Class FrmOrderModify
 
     Private Sub ToModifyOrder()
 
-        Dim OrderClass As New OrderClass
-        Dim myoc = OrderClass
-        With myoc
+        Dim ModifyOrder As New OrderClass
+        With ModifyOrder
             '1.Information from orders
             .OrderAction = TxtOrderAction.Text
             .AccountName = TxtOrderAccountName.Text.Trim
@@ -31,8 +30,8 @@ Public Class FrmOrderModify
             ' Local time as 17 digits, year through milliseconds.
             .OrderSubmitTime = Now.ToString("yyyyMMddHHmmssfff")
         End With
-        LblSubmitTime.Text = OrderClass.OrderSubmitTime
-        Call PlaceModifyOrderTD(OrderClass)
+        LblSubmitTime.Text = ModifyOrder.OrderSubmitTime
+        Call PlaceModifyOrderTD(ModifyOrder)
     End Sub
 
     Private Sub FrmModifyOrder_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -80,8 +80,6 @@ Public Module TDInfoHttp
 
 
     Public Function GetWebStrTD(ByVal url As String, ByRef cookies As CookieContainer, ByVal hasCookie As Boolean, ByVal Header As String, ByVal PostMsg As String, Optional ByRef encType As String = "UTF-8", Optional ByRef refer As String = "") As String
-        Dim str As String = ""
-
         ' Callers may pass a bare host and path; the scheme is added so WebRequest.Create gets an
         ' absolute https URL.
         If Not url.StartsWith("https://") Then
@@ -131,9 +129,8 @@ Public Module TDInfoHttp
         End With
 
 
-        Dim ErrorMsg As String = "asdfd"
-        str = WebFunctions.GetHttpResponse_Broker(CurrentReq, ErrorMsg, BK)
-        Return str
+        Dim NotLogInMsg As String = "asdfd"
+        Return WebFunctions.GetHttpResponse_Broker(CurrentReq, NotLogInMsg, BK)
     End Function
 
 

@@ -175,8 +175,7 @@ Module WebFunctions
         Str_Set_Cookie = Regex.Replace(Str_Set_Cookie, "(expires=[a-z]+),", "$1^^", RegexOptions.IgnoreCase)
 
         Strs = Split(Str_Set_Cookie, ",")
-        Dim tmpInt = Strs.Count
-        For tmpInt = 0 To Strs.Count - 1
+        For tmpInt As Integer = 0 To Strs.Count - 1
             CurrCookieStr = Strs(tmpInt)
             GetCookieFromHeader(CurrCookieStr, BK)
         Next
