@@ -4,7 +4,7 @@ Module InitializeTDBroker
     ''' This is the field separator for every settings file, so a field value that contains "^^^^"
     ''' would shift the columns.
     ''' </summary>
-    Public s As String = "^^^^"
+    Public SettingsSeparator As String = "^^^^"
     ''' <summary>
     ''' Run this before any save, because StreamWriter does not create missing folders.
     ''' </summary>
@@ -52,7 +52,7 @@ Module InitializeTDBroker
         Dim Lines() As String = System.IO.File.ReadAllLines(FileName)
 
         Dim SplitedString() As String
-        SplitedString = Split(Lines(1), s)
+        SplitedString = Split(Lines(1), SettingsSeparator)
 
         FrmTDWeb.TxtIP.Text = SplitedString(0)
         FrmTDWeb.TxtPort.Text = SplitedString(1)
@@ -67,10 +67,10 @@ Module InitializeTDBroker
         Dim OutputFile As New System.IO.StreamWriter(FileName, False)
 
         '-------------------------------------------
-        LineStr = "AtomTraderIP" & "^^^^" & "Port"
+        LineStr = "AtomTraderIP" & SettingsSeparator & "Port"
         OutputFile.WriteLine(LineStr)
 
-        LineStr = FrmTDWeb.TxtIP.Text & s & FrmTDWeb.TxtPort.Text
+        LineStr = FrmTDWeb.TxtIP.Text & SettingsSeparator & FrmTDWeb.TxtPort.Text
         OutputFile.WriteLine(LineStr)
 
         '----------
@@ -97,7 +97,7 @@ Module InitializeTDBroker
         ' Starts at 1 to skip the header. Each form row needs at least 11 fields.
         For i As Integer = 1 To Lines.Length - 1
 
-            SplitedString = Split(Lines(i), s)
+            SplitedString = Split(Lines(i), SettingsSeparator)
 
             If SplitedString(1) = "Form" Then
                 ctlName = SplitedString(0)
@@ -146,17 +146,17 @@ Module InitializeTDBroker
         Dim OutputFile As New System.IO.StreamWriter(FileName, False)
 
         'Form
-        LineStr = "ControlName" & "^^^^" & _
-                  "Type" & "^^^^" & _
-                  "Left" & "^^^^" & _
-                  "Top" & "^^^^" & _
-                  "Width" & "^^^^" & _
-                  "Height" & "^^^^" & _
-                  "Symbol" & "^^^^" & _
-                  "BarSize" & "^^^^" & _
-                  "Visible" & "^^^^" & _
-                  "Checked" & "^^^^" & _
-                  "WindowState" & "^^^^" & _
+        LineStr = "ControlName" & SettingsSeparator & _
+                  "Type" & SettingsSeparator & _
+                  "Left" & SettingsSeparator & _
+                  "Top" & SettingsSeparator & _
+                  "Width" & SettingsSeparator & _
+                  "Height" & SettingsSeparator & _
+                  "Symbol" & SettingsSeparator & _
+                  "BarSize" & SettingsSeparator & _
+                  "Visible" & SettingsSeparator & _
+                  "Checked" & SettingsSeparator & _
+                  "WindowState" & SettingsSeparator & _
                   "ColumnWidth"
 
         OutputFile.WriteLine(LineStr)
@@ -181,17 +181,17 @@ Module InitializeTDBroker
             If BarSize.Length = 0 Then BarSize = " "
 
             With frm
-                LineStr = .Name & s & _
-                          "Form" & s & _
-                         .Left & s & _
-                         .Top & s & _
-                         .Width & s & _
-                         .Height & s & _
-                          Symbol & s & _
-                          BarSize & s & _
-                          .Visible & s & _
-                          "False" & s & _
-                         .WindowState & s & _
+                LineStr = .Name & SettingsSeparator & _
+                          "Form" & SettingsSeparator & _
+                         .Left & SettingsSeparator & _
+                         .Top & SettingsSeparator & _
+                         .Width & SettingsSeparator & _
+                         .Height & SettingsSeparator & _
+                          Symbol & SettingsSeparator & _
+                          BarSize & SettingsSeparator & _
+                          .Visible & SettingsSeparator & _
+                          "False" & SettingsSeparator & _
+                         .WindowState & SettingsSeparator & _
                          ColumnWidth
 
                 OutputFile.WriteLine(LineStr)
