@@ -180,23 +180,23 @@ Module DataCommunWith_C
         ''''    2. Account 
         ''''    3. Holding Item
         ''''    4. Holding Item
-        Dim tmpMsg As String = "AccountHolding" & zz & myAccount.AccountName
+        Dim tmpMsg As String = "AccountHolding" & MsgPartSeparator & myAccount.AccountName
         If myAccount.AccountHoldingList.Count > 0 Then
-            tmpMsg &= zz
+            tmpMsg &= MsgPartSeparator
             Dim cnt As Integer = 0
             For Each myHUnit As HoldingClass In myAccount.AccountHoldingList
                 Dim tmpX As String
                 If cnt = 0 Then
                     tmpX = ""
                 Else
-                    tmpX = xx
+                    tmpX = MsgItemSeparator
                 End If
                 cnt += 1
                 With myHUnit
-                    tmpMsg &= tmpX & .AccountName & yy & .Symbol & yy & .Description &
-                        yy & .ExChange & yy & .TotalQty & yy & .SettledQty &
-                        yy & .MKTPrice & yy & .AvgCost & yy & .MKTValue &
-                        yy & .BookValue & yy & .PLUnrealized
+                    tmpMsg &= tmpX & .AccountName & MsgFieldSeparator & .Symbol & MsgFieldSeparator & .Description &
+                        MsgFieldSeparator & .ExChange & MsgFieldSeparator & .TotalQty & MsgFieldSeparator & .SettledQty &
+                        MsgFieldSeparator & .MKTPrice & MsgFieldSeparator & .AvgCost & MsgFieldSeparator & .MKTValue &
+                        MsgFieldSeparator & .BookValue & MsgFieldSeparator & .PLUnrealized
                 End With
             Next
         End If
@@ -209,24 +209,24 @@ Module DataCommunWith_C
         ''''    2. Account 
         ''''    3. Order
         ''''    4. Order
-        Dim tmpMsg As String = "AccountOrderStatus" & zz & myAccount.AccountName
+        Dim tmpMsg As String = "AccountOrderStatus" & MsgPartSeparator & myAccount.AccountName
         If myAccount.AccountOrderList.Count > 0 Then
-            tmpMsg &= zz
+            tmpMsg &= MsgPartSeparator
             Dim cnt As Integer = 0
             For Each myHUnit As OrderClass In myAccount.AccountOrderList
                 Dim tmpX As String
                 If cnt = 0 Then
                     tmpX = ""
                 Else
-                    tmpX = xx
+                    tmpX = MsgItemSeparator
                 End If
                 cnt += 1
                 With myHUnit
                     If .QtyFilled Is Nothing Then .QtyFilled = ""
-                    tmpMsg &= tmpX & .AccountName & yy & .Symbol & yy & .ExChange &
-                        yy & .OrderAction & yy & .OrderType & yy & .Duration & yy & .OrderPrice &
-                        yy & .QtyOrder & yy & .QtyFilled & yy & .OrderExpireDate & yy & .LastUpdate &
-                        yy & .OrderStatus & yy & .OrderIdBroker & yy & .OrderSubmitTime & yy & .AvgFilledPrice
+                    tmpMsg &= tmpX & .AccountName & MsgFieldSeparator & .Symbol & MsgFieldSeparator & .ExChange &
+                        MsgFieldSeparator & .OrderAction & MsgFieldSeparator & .OrderType & MsgFieldSeparator & .Duration & MsgFieldSeparator & .OrderPrice &
+                        MsgFieldSeparator & .QtyOrder & MsgFieldSeparator & .QtyFilled & MsgFieldSeparator & .OrderExpireDate & MsgFieldSeparator & .LastUpdate &
+                        MsgFieldSeparator & .OrderStatus & MsgFieldSeparator & .OrderIdBroker & MsgFieldSeparator & .OrderSubmitTime & MsgFieldSeparator & .AvgFilledPrice
                 End With
             Next
         End If

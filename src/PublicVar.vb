@@ -4,8 +4,8 @@ Module PublicVar
     ''' </summary>
     Public BK As New Class_Broker
 
-    Public xx As String = "###" 'this is just for some test data usage, for example, when record order in the log file.
-    Public yy As String = ","
-    Public zz As String = "|"
+    Public MsgItemSeparator As String = "###" ' between the items (accounts, holdings, orders) of one platform message
+    Public MsgFieldSeparator As String = ","
+    Public MsgPartSeparator As String = "|"
     Public iiii As Integer
 End Module

@@ -32,11 +32,11 @@ Module TD_AccountSummary
         Dim tmpMsg As String = "AccountSummary"
         Dim cnt As Integer = 0
         For Each myAccount As AccountClass In AccountList
-            tmpMsg &= If(cnt = 0, zz, xx)
+            tmpMsg &= If(cnt = 0, MsgPartSeparator, MsgItemSeparator)
             cnt += 1
             With myAccount
-                tmpMsg &= .AccountName & yy & .Currency & yy & .AccountType & yy & .NetEquity &
-                    yy & .Cash & yy & .PositonValue & yy & .PositonCost
+                tmpMsg &= .AccountName & MsgFieldSeparator & .Currency & MsgFieldSeparator & .AccountType & MsgFieldSeparator & .NetEquity &
+                    MsgFieldSeparator & .Cash & MsgFieldSeparator & .PositonValue & MsgFieldSeparator & .PositonCost
             End With
         Next
         SendMsgToTradingPlatform(tmpMsg)
