@@ -213,7 +213,7 @@ Module DataCommunWith_C
         If myAccount.AccountOrderList.Count > 0 Then
             tmpMsg &= MsgPartSeparator
             Dim cnt As Integer = 0
-            For Each myHUnit As OrderClass In myAccount.AccountOrderList
+            For Each myOrder As OrderClass In myAccount.AccountOrderList
                 Dim tmpX As String
                 If cnt = 0 Then
                     tmpX = ""
@@ -221,7 +221,7 @@ Module DataCommunWith_C
                     tmpX = MsgItemSeparator
                 End If
                 cnt += 1
-                With myHUnit
+                With myOrder
                     If .QtyFilled Is Nothing Then .QtyFilled = ""
                     tmpMsg &= tmpX & .AccountName & MsgFieldSeparator & .Symbol & MsgFieldSeparator & .ExChange &
                         MsgFieldSeparator & .OrderAction & MsgFieldSeparator & .OrderType & MsgFieldSeparator & .Duration & MsgFieldSeparator & .OrderPrice &

@@ -46,7 +46,7 @@ Public Module TDInfoHttp
 
         Dim beginPos As Integer
         Dim lengthOfDiv As Integer
-        Dim beginH3 As Integer
+        Dim beginDiv As Integer
         Dim endDiv As Integer
 
         lengthOfDiv = Len(divBegin)
@@ -55,8 +55,8 @@ Public Module TDInfoHttp
             Return ""
         End If
 
-        beginH3 = InStr(1, code, divBegin)
-        beginPos = beginH3 + lengthOfDiv
+        beginDiv = InStr(1, code, divBegin)
+        beginPos = beginDiv + lengthOfDiv
 
         ' The search for divEnd starts at beginPos, so an end marker right after divBegin gives "".
         endDiv = InStr(beginPos, code, divEnd)
