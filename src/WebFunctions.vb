@@ -16,7 +16,7 @@ Module WebFunctions
 
     Sub Ini_HttpHandler()
         Dim HttpHandler As New Http2CustomHandler()
-        HttpHandler.AutomaticDecompression = CType(DecompressionMethods.GZip + DecompressionMethods.Deflate, DecompressionMethods)
+        HttpHandler.AutomaticDecompression = DecompressionMethods.GZip Or DecompressionMethods.Deflate
         HttpClient_TD = New System.Net.Http.HttpClient(HttpHandler)
         HttpReqMessage_TD.Version = New Version(2, 0)
     End Sub
