@@ -136,7 +136,7 @@ Public Class AccountInfo
         Dim DgvTemp As DataGridView
         ' SourceControl is the grid the menu was opened on.
         DgvTemp = CxtMenuOrderStatus.SourceControl
-        If DgvTemp.CurrentRow Is Nothing = False Then
+        If DgvTemp.CurrentRow IsNot Nothing Then
             ModifyCurrentRowOrder(DgvTemp.CurrentRow, Me.Left, Me.Top)
         End If
     End Sub
@@ -144,7 +144,7 @@ Public Class AccountInfo
     Private Sub ToolStripCancelOrder_Click(sender As Object, e As EventArgs) Handles ToolStripCancelOrder.Click
         Dim DgvTemp As DataGridView
         DgvTemp = CxtMenuOrderStatus.SourceControl
-        If DgvTemp.CurrentRow Is Nothing = False Then
+        If DgvTemp.CurrentRow IsNot Nothing Then
             CancelCurrentRowOrder(DgvTemp.CurrentRow)
         End If
     End Sub
@@ -159,7 +159,7 @@ Public Class AccountInfo
     Private Sub GetNewOrderInfo(ByVal NewOrderAction As String)
         Dim dgvPfolio As DataGridView
         dgvPfolio = CxtMenuHoldings.SourceControl
-        If dgvPfolio.CurrentRow Is Nothing = False Then
+        If dgvPfolio.CurrentRow IsNot Nothing Then
             Dim CurrRow As DataGridViewRow
             CurrRow = dgvPfolio.CurrentRow
             Dim tmpPrice As Single
