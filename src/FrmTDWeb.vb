@@ -120,9 +120,9 @@ Public Class FrmTDWeb
         InitializeTDBroker.SaveAppSettings("C:\Stock\AtomBrokerData\AppSettings.txt")
         DataCommunWith_C.InitializeSocket_C()
         DataCommunWith_C.MyDataSocket.ConnectToServer()
-        ' Checking the box raises CheckStateChanged, which starts the refresh loop. If it is
-        ' already checked, no event fires.
-        ChkAutoRefresh.Checked = True
+        ' Setting CheckState raises CheckStateChanged, which starts the refresh loop; under Mono, setting
+        ' Checked does not. If it is already checked, no event fires.
+        ChkAutoRefresh.CheckState = CheckState.Checked
 
     End Sub
 

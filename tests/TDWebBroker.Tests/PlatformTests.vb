@@ -57,9 +57,10 @@ Public Class PlatformTests
                           End Sub)
         Dim Accepting As Task(Of TcpClient) = ProgramFixture.Platform.AcceptTcpClientAsync()
         ' The click runs on the program's thread while this one waits for the connection.
-        ProgramFixture.Host.BeginInvoke(New Action(Sub() DataCommunWith_C.MainForm.btnGetAccountInfo.PerformClick()))
+        Dim Clicking As IAsyncResult = ProgramFixture.Host.BeginInvoke(New Action(Sub() DataCommunWith_C.MainForm.btnGetAccountInfo.PerformClick()))
         Assert.True(Accepting.Wait(90000), "the program connects to the platform")
         ProgramFixture.WaitUntil(Function() DataCommunWith_C.MainForm.ChkAutoRefresh.Checked, "auto-refresh on")
+        Assert.False(Clicking.IsCompleted, "the click goes on in the auto-refresh loop")
         ProgramFixture.Ui(Sub()
                               Assert.Equal(2, Account.AccountList.Count)
                               Assert.True(Account.AccountList.All(Function(a) a.HoldingScanned And a.OrderScanned))
@@ -67,6 +68,7 @@ Public Class PlatformTests
                               DataCommunWith_C.MyDataSocket.CloseSockets()
                               DataCommunWith_C.MainForm.ChkAutoRefresh.Checked = False
                           End Sub)
+        Assert.True(Clicking.AsyncWaitHandle.WaitOne(5000), "unchecking AutoRefresh ends the loop")
         Accepting.Result.Close()
         Assert.Equal("127.0.0.1^^^^" & ProgramFixture.PlatformPort(), File.ReadAllLines(ProgramFixture.DataDir & "AppSettings.txt")(1))
     End Sub
