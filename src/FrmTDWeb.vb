@@ -225,6 +225,9 @@ Public Class FrmTDWeb
     Private Sub ChkAutoRefresh_CheckStateChanged(sender As Object, e As EventArgs) Handles ChkAutoRefresh.CheckStateChanged
         If ChkAutoRefresh.Checked Then
             RefreshHoldingAndOrders()
+            ' Closing the window ends the loop. Mono's DoEvents, inside Delay, drops the quit message that
+            ' the close posts, so the message loop is ended here.
+            If IsDisposed Then Application.ExitThread()
         Else
 
         End If

@@ -4,6 +4,7 @@ Public Class StartAndBrowseTests
     <Fact>
     Public Sub StartRestoresAppSettingsAndWindowSettingsAndTakesTheBrokersCookies()
         Dim Form As FrmTDWeb = ProgramFixture.Main()
+        Dim Platform As New PlatformPeer
         ' Checking AutoRefresh, as a click does, loops inside its handler; closing the window ends the loop.
         Dim Refreshing As IAsyncResult = ProgramFixture.Host.BeginInvoke(New Action(Sub() Form.ChkAutoRefresh.CheckState = CheckState.Checked))
         ProgramFixture.Ui(Sub()
@@ -15,13 +16,20 @@ Public Class StartAndBrowseTests
                               Form.Close()
                           End Sub)
         Assert.True(Refreshing.AsyncWaitHandle.WaitOne(5000), "closing the window ends the auto-refresh loop")
+        Assert.True(ProgramFixture.UiThread.Join(5000), "closing the window ends the program's message loop")
+        Platform.WaitFor("Exit")
         Assert.Contains("FrmTDWeb^^^^Form^^^^40^^^^30^^^^1000^^^^700", File.ReadAllText(ProgramFixture.DataDir & "WindowSettings.txt"))
 
+        ' A connect error that comes once the window is gone has no list to go to, and is dropped.
+        Dim Closed As New TcpListener(IPAddress.Loopback, 0)
+        Closed.Start()
+        DataCommunWith_C.MyDataSocket.PortServer = CType(Closed.LocalEndpoint, IPEndPoint).Port
+        Closed.Stop()
+        DataCommunWith_C.MyDataSocket.ConnectToServer()
+
         ' As a new start of the program would, the closed window is gone from the registered forms.
-        ProgramFixture.Ui(Sub()
-                              InitializeTDBroker.FormsCollection.Forms.Remove(Form)
-                              Program.Forms.FrmTDWeb.Show()
-                          End Sub)
+        InitializeTDBroker.FormsCollection.Forms.Remove(Form)
+        ProgramFixture.Start()
         Dim Reopened As FrmTDWeb = ProgramFixture.Main()
         Assert.NotSame(Form, Reopened)
         Assert.Equal(New Size(1000, 700), ProgramFixture.Ui(Function() Reopened.Size))

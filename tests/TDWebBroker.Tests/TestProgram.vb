@@ -7,6 +7,7 @@ Public Class ProgramFixture
     Public Const DataDir As String = "C:/Stock/AtomBrokerData/"
     Public Shared Host As Control
     Public Shared Platform As TcpListener
+    Public Shared UiThread As Thread
 
     Public Sub New()
         ' The runner works in the tests' folder, where tests/run.sh made the program's data folder anew.
@@ -16,15 +17,21 @@ Public Class ProgramFixture
         Platform = New TcpListener(IPAddress.Loopback, 0)
         Platform.Start()
         File.WriteAllLines(DataDir & "AppSettings.txt", {"AtomTraderIP^^^^Port", "127.0.0.1^^^^" & PlatformPort()})
+        Start()
+    End Sub
 
+    ''' <summary>
+    ''' Starts the program's thread and shows its main form, as a start of the program does.
+    ''' </summary>
+    Public Shared Sub Start()
         Dim Ready As New ManualResetEvent(False)
-        Dim UiThread As New Thread(Sub()
-                                       Host = New Control()
-                                       Dim CreateHandle As IntPtr = Host.Handle
-                                       Ready.Set()
-                                       AddHandler Application.ThreadException, Sub(sender, e) Console.WriteLine("On the program's thread: " & e.Exception.ToString)
-                                       Application.Run()
-                                   End Sub)
+        UiThread = New Thread(Sub()
+                                Host = New Control()
+                                Dim CreateHandle As IntPtr = Host.Handle
+                                Ready.Set()
+                                AddHandler Application.ThreadException, Sub(sender, e) Console.WriteLine("On the program's thread: " & e.Exception.ToString)
+                                Application.Run()
+                            End Sub)
         UiThread.SetApartmentState(ApartmentState.STA)
         UiThread.IsBackground = True
         UiThread.Start()
