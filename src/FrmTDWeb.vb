@@ -226,8 +226,12 @@ Public Class FrmTDWeb
         If ChkAutoRefresh.Checked Then
             RefreshHoldingAndOrders()
             ' Closing the window ends the loop. Mono's DoEvents, inside Delay, drops the quit message that
-            ' the close posts, so the message loop is ended here.
-            If IsDisposed Then Application.ExitThread()
+            ' the close posts, so the message loop is ended here. Mono posts a quit message to the
+            ' application's main form and loses it once that form is gone, so the form is taken off first.
+            If IsDisposed Then
+                My.Application.ApplicationContext.MainForm = Nothing
+                Application.ExitThread()
+            End If
         Else
 
         End If
