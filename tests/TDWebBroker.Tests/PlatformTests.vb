@@ -24,10 +24,7 @@ Public Class PlatformTests
                               Dim Form As FrmTDWeb = DataCommunWith_C.MainForm
                               DataCommunWith_C.MyDataSocket = Nothing
                               Form.BtnDisconnect.PerformClick()
-                              Dim Closed As New TcpListener(IPAddress.Loopback, 0)
-                              Closed.Start()
-                              Form.TxtPort.Text = CType(Closed.LocalEndpoint, IPEndPoint).Port.ToString
-                              Closed.Stop()
+                              Form.TxtPort.Text = ProgramFixture.ClosedPort().ToString
                               Form.BtnConnect.PerformClick()
                               GeneralFunctions.Delay(300)
                               Form.TxtPort.Text = ProgramFixture.PlatformPort().ToString

@@ -21,10 +21,7 @@ Public Class StartAndBrowseTests
         Assert.Contains("FrmTDWeb^^^^Form^^^^40^^^^30^^^^1000^^^^700", File.ReadAllText(ProgramFixture.DataDir & "WindowSettings.txt"))
 
         ' A connect error that comes once the window is gone has no list to go to, and is dropped.
-        Dim Closed As New TcpListener(IPAddress.Loopback, 0)
-        Closed.Start()
-        DataCommunWith_C.MyDataSocket.PortServer = CType(Closed.LocalEndpoint, IPEndPoint).Port
-        Closed.Stop()
+        DataCommunWith_C.MyDataSocket.PortServer = ProgramFixture.ClosedPort()
         DataCommunWith_C.MyDataSocket.ConnectToServer()
 
         ' As a new start of the program would, the closed window is gone from the registered forms.

@@ -44,6 +44,17 @@ Public Class ProgramFixture
     End Function
 
     ''' <summary>
+    ''' A port on 127.0.0.1 where nothing listens.
+    ''' </summary>
+    Public Shared Function ClosedPort() As Integer
+        Dim Closed As New TcpListener(IPAddress.Loopback, 0)
+        Closed.Start()
+        Dim Port As Integer = CType(Closed.LocalEndpoint, IPEndPoint).Port
+        Closed.Stop()
+        Return Port
+    End Function
+
+    ''' <summary>
     ''' Runs the work on the program's thread and waits for it; its exception is the test's.
     ''' </summary>
     Public Shared Sub Ui(ByVal Work As Action)
