@@ -60,6 +60,7 @@ Public Class FrmTDWeb
     Private Sub frmTDWeb_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Unchecking ends the auto-refresh loop, which would otherwise outlive the window.
         ChkAutoRefresh.Checked = False
+        AddHandler Application.Idle, AddressOf EndMessageLoopAfterClose
         InitializeTDBroker.SaveFormAndControlSettings("C:\Stock\AtomBrokerData\WindowSettings.txt")
         FileProcess.SaveHoldingToFile()
         FileProcess.SaveOrdersToFile()
@@ -77,6 +78,20 @@ Public Class FrmTDWeb
                 iiii = 1
             End If
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Ends the message loop once it is idle after the close with no click left waiting in Delay. Mono's
+    ''' DoEvents, inside Delay, drops the quit message that the close posts, and also the one posted here
+    ''' while a click still waits (Mono may raise Idle inside a wait that another click's wait ran in).
+    ''' Mono posts a quit message to the application's main form and loses it once that form is gone, so
+    ''' the form is taken off first.
+    ''' </summary>
+    Private Sub EndMessageLoopAfterClose(sender As Object, e As EventArgs)
+        If GeneralFunctions.DelayDepth > 0 Then Exit Sub
+        RemoveHandler Application.Idle, AddressOf EndMessageLoopAfterClose
+        My.Application.ApplicationContext.MainForm = Nothing
+        Application.ExitThread()
     End Sub
 
     Private Sub btnGo_Click(sender As Object, e As EventArgs) Handles btnGo.Click
@@ -116,6 +131,8 @@ Public Class FrmTDWeb
         GeneralFunctions.Delay(2000)
 
         Account.GetAccountHoldingAndOrders("ALL")
+        ' A window closed while the accounts were read is not connected or refreshed.
+        If IsDisposed Then Exit Sub
         PublicVar.BK.Logout_Msg_Sent = False
         InitializeTDBroker.SaveAppSettings("C:\Stock\AtomBrokerData\AppSettings.txt")
         DataCommunWith_C.InitializeSocket_C()
@@ -225,13 +242,6 @@ Public Class FrmTDWeb
     Private Sub ChkAutoRefresh_CheckStateChanged(sender As Object, e As EventArgs) Handles ChkAutoRefresh.CheckStateChanged
         If ChkAutoRefresh.Checked Then
             RefreshHoldingAndOrders()
-            ' Closing the window ends the loop. Mono's DoEvents, inside Delay, drops the quit message that
-            ' the close posts, so the message loop is ended here. Mono posts a quit message to the
-            ' application's main form and loses it once that form is gone, so the form is taken off first.
-            If IsDisposed Then
-                My.Application.ApplicationContext.MainForm = Nothing
-                Application.ExitThread()
-            End If
         Else
 
         End If

@@ -103,13 +103,20 @@ Module GeneralFunctions
         Return System.Text.RegularExpressions.Regex.Replace(InputStr, "[^A-Za-z0-9-/. :]", "").Trim
     End Function
 
+    ''' <summary>
+    ''' How many Delay calls are waiting now; a click made during another's wait runs inside it.
+    ''' </summary>
+    Public DelayDepth As Integer
+
     '------Use this for BK trading----------
     Public Sub Delay(ByVal Interval As Long)
         Dim TimeCount As Long = System.Environment.TickCount
+        DelayDepth += 1
         While System.Environment.TickCount - TimeCount < Interval
             Sleep(1)
             System.Windows.Forms.Application.DoEvents()
         End While
+        DelayDepth -= 1
     End Sub
 
 

@@ -5,7 +5,9 @@ Public Class StartAndBrowseTests
     Public Sub StartRestoresAppSettingsAndWindowSettingsAndTakesTheBrokersCookies()
         Dim Form As FrmTDWeb = ProgramFixture.Main()
         Dim Platform As New PlatformPeer
-        ' Checking AutoRefresh, as a click does, loops inside its handler; closing the window ends the loop.
+        ' GetHoldings waits in Delay for its page; AutoRefresh, checked meanwhile as a click does, loops inside
+        ' that wait. Closing the window ends the refresh loop, and the message loop once both clicks have returned.
+        ProgramFixture.Host.BeginInvoke(New Action(Sub() ProgramFixture.OtherTab().BtnGetHoldings.PerformClick()))
         Dim Refreshing As IAsyncResult = ProgramFixture.Host.BeginInvoke(New Action(Sub() Form.ChkAutoRefresh.CheckState = CheckState.Checked))
         ProgramFixture.Ui(Sub()
                               Assert.Equal("127.0.0.1", Form.TxtIP.Text)
