@@ -82,8 +82,9 @@ Public Class FrmTDWeb
 
     ''' <summary>
     ''' Ends the message loop once it is idle after the close with no click left waiting in Delay. Mono's
-    ''' DoEvents, inside Delay, drops the quit message that the close posts, and also the one posted here
-    ''' while a click still waits (Mono may raise Idle inside a wait that another click's wait ran in).
+    ''' DoEvents, inside Delay, drops the quit message that the close posts, and would drop one posted here
+    ''' while a click still waits: Mono raises no Idle inside DoEvents but turns Idle back on as each
+    ''' DoEvents ends, so a click that waited inside another click's wait lets Idle come in the outer wait.
     ''' Mono posts a quit message to the application's main form and loses it once that form is gone, so
     ''' the form is taken off first.
     ''' </summary>
